@@ -748,13 +748,13 @@ Public Class GalapagosEditor
             Exit Sub
         End If
 
-        m_delegate = New GalapagosFitnessDelegate
         Dim target As IGH_Param = doc.FindParameter(m_owner.Output)
         If (target Is Nothing) Then
             Grasshopper.Tracing.Assert(New Guid("{8F18B8C3-E29A-4a87-AB52-57859986BC25}"), "Phenotype parameter could not be found")
             Exit Sub
         End If
 
+        m_delegate = New GalapagosFitnessDelegate
         m_delegate.PhenoType = target
         For Each id As Guid In Me.m_owner.Inputs
             Dim gene As IGH_DocumentObject = doc.FindObject(id, True)
