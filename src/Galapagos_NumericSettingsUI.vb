@@ -321,6 +321,7 @@ Public Class Galapagos_NumericSettingsUI
         ' Disable/Enable runtime field
         RuntimeHours.Enabled = RuntimeLimit.Checked
         RuntimeMinutes.Enabled = RuntimeLimit.Checked
+        If (m_settings IsNot Nothing) Then m_settings.UseRuntimeLimit = RuntimeLimit.Checked
     End Sub
 
     ' On changing runtime hours
