@@ -720,7 +720,7 @@ Public Class GalapagosEditor
         If (m_settings.UseRuntimeLimit) Then
             ' The start time is stamped when each solver starts, so the runtime limit is measured
             ' from that run's start.
-            m_abort = (m_settings.RuntimeLimit < (DateTime.Now - m_start))
+            m_abort = m_abort OrElse (m_settings.RuntimeLimit < (DateTime.Now - m_start))
         End If
 
         Dim rc As Boolean

@@ -44,7 +44,7 @@ Public Class SettingsPanelTests
                    Assert.Equal(3.25, s.Threshold)
                    Assert.False(ui.RuntimeHours.Enabled OrElse ui.RuntimeMinutes.Enabled)
                    ui.RuntimeLimit.Checked = True
-                   Assert.True(ui.RuntimeHours.Enabled AndAlso ui.RuntimeMinutes.Enabled)
+                   Assert.True(s.UseRuntimeLimit AndAlso ui.RuntimeHours.Enabled AndAlso ui.RuntimeMinutes.Enabled)
                    ui.RuntimeHours.Value = 2
                    ui.RuntimeMinutes.Value = 30
                    Assert.Equal(New TimeSpan(2, 30, 0), s.RuntimeLimit)
@@ -52,16 +52,6 @@ Public Class SettingsPanelTests
                        scroller.Value = 7
                    Next
                    Assert.Equal({7, 7, 7, 7, 7, 7, 7, 0.9999}, {s.GA_FruitlessLimit, s.GA_InitialSize, s.GA_InitialBoost, s.GA_MaintainPercentage, s.GA_InbreedingFactor, s.SA_InitialEnergy, s.SA_DriftRate, s.SA_EnergyDecay})
-               End Sub)
-    End Sub
-
-    ''' <summary>Job 13: the runtime limit checkbox decides whether the run uses the limit.</summary>
-    <Fact>
-    Public Sub RuntimeLimitCheckboxSetsUseRuntimeLimit()
-        Ui.Run(Sub()
-                   Dim s As New GP_SolverSettings()
-                   Panel(s).RuntimeLimit.Checked = True
-                   Assert.True(s.UseRuntimeLimit)
                End Sub)
     End Sub
 
