@@ -44,6 +44,62 @@ Namespace Galapagos.GUI
   End Class
 
   ''' <summary>
+  ''' A control showing genomes, one of which may be selected; setting the selection raises nothing,
+  ''' only a click that changes it raises SelectionChanged.
+  ''' </summary>
+  Public MustInherit Class GP_GenomeView
+    Inherits UserControl
+
+    Protected m_index As Integer = -1
+
+    Public Event SelectionChanged(sender As Object, e As GP_GenomeEventArgs)
+
+    Protected Sub New()
+      DoubleBuffered = True
+      ResizeRedraw = True
+      BackColor = SystemColors.Window
+    End Sub
+
+    Public ReadOnly Property Genomes As New List(Of GP_Genome)
+
+    Public Property SelectedIndex As Integer
+      Get
+        Return If(m_index < Genomes.Count, m_index, -1)
+      End Get
+      Set(value As Integer)
+        m_index = If(value >= 0 AndAlso value < Genomes.Count, value, -1)
+        Invalidate()
+      End Set
+    End Property
+    ''' <summary>
+    ''' Setting selects that genome when shown, else none.
+    ''' </summary>
+    Public Property SelectedGenome As GP_Genome
+      Get
+        Return If(SelectedIndex < 0, Nothing, Genomes(SelectedIndex))
+      End Get
+      Set(value As GP_Genome)
+        SelectedIndex = If(value Is Nothing, -1, Genomes.IndexOf(value))
+      End Set
+    End Property
+
+    Public Overridable Sub Clear()
+      Genomes.Clear()
+      m_index = -1
+      Invalidate()
+    End Sub
+
+    ''' <summary>
+    ''' Selects the genome a click picked (-1 for none).
+    ''' </summary>
+    Protected Sub ClickSelect(index As Integer)
+      If index = SelectedIndex Then Return
+      SelectedIndex = index
+      RaiseEvent SelectionChanged(Me, New GP_GenomeEventArgs(SelectedGenome))
+    End Sub
+  End Class
+
+  ''' <summary>
   ''' Drawing helpers of the feedback controls.
   ''' </summary>
   Friend Module GP_Draw

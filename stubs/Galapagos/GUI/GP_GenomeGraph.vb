@@ -8,50 +8,13 @@ Namespace Galapagos.GUI
   ''' population's limits. A click picks the nearest line.
   ''' </summary>
   Public Class GP_GenomeGraph
-    Inherits UserControl
+    Inherits GP_GenomeView
 
-    Private m_index As Integer = -1
-
-    Public Event SelectionChanged(sender As Object, e As GP_GenomeEventArgs)
-
-    Public Sub New()
-      DoubleBuffered = True
-      ResizeRedraw = True
-      BackColor = SystemColors.Window
-    End Sub
-
-    Public ReadOnly Property Genomes As New List(Of GP_Genome)
     Public Property PopulationLimitEdge As Color = Color.Navy
     Public Property PopulationLimitFill As Color = Color.LightSteelBlue
     Public Property SelectedGraph As Color = Color.DarkRed
     Public Property SelectedBlur As Color = Color.Gold
 
-    Public Property SelectedIndex As Integer
-      Get
-        Return If(m_index < Genomes.Count, m_index, -1)
-      End Get
-      Set(value As Integer)
-        m_index = If(value >= 0 AndAlso value < Genomes.Count, value, -1)
-        Invalidate()
-      End Set
-    End Property
-    ''' <summary>
-    ''' Setting selects that genome when shown, else none; only a click raises SelectionChanged.
-    ''' </summary>
-    Public Property SelectedGenome As GP_Genome
-      Get
-        Return If(SelectedIndex < 0, Nothing, Genomes(SelectedIndex))
-      End Get
-      Set(value As GP_Genome)
-        SelectedIndex = If(value Is Nothing, -1, Genomes.IndexOf(value))
-      End Set
-    End Property
-
-    Public Sub Clear()
-      Genomes.Clear()
-      m_index = -1
-      Invalidate()
-    End Sub
     Public Sub AddGenome(genomes As IEnumerable(Of GP_Genome))
       Me.Genomes.AddRange(genomes)
       Invalidate()
@@ -109,10 +72,7 @@ Namespace Galapagos.GUI
           If d < dist Then dist = d : best = i
         Next
       Next
-      If best <> SelectedIndex Then
-        SelectedIndex = best
-        RaiseEvent SelectionChanged(Me, New GP_GenomeEventArgs(SelectedGenome))
-      End If
+      ClickSelect(best)
     End Sub
   End Class
 

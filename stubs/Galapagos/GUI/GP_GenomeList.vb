@@ -8,50 +8,21 @@ Namespace Galapagos.GUI
   ''' a row. The height follows the rows, for a scrolling container.
   ''' </summary>
   Public Class GP_GenomeList
-    Inherits UserControl
+    Inherits GP_GenomeView
 
     Private Const RowHeight As Integer = 16
-    Private m_index As Integer = -1
-
-    Public Event SelectionChanged(sender As Object, e As GP_GenomeEventArgs)
 
     Public Sub New()
-      DoubleBuffered = True
-      ResizeRedraw = True
-      BackColor = SystemColors.Window
       Changed()
     End Sub
 
-    Public ReadOnly Property Genomes As New List(Of GP_Genome)
     ''' <summary>
     ''' Only the fittest MaxCount genomes are kept; 0 keeps all.
     ''' </summary>
     Public Property MaxCount As Integer
 
-    Public Property SelectedIndex As Integer
-      Get
-        Return If(m_index < Genomes.Count, m_index, -1)
-      End Get
-      Set(value As Integer)
-        m_index = If(value >= 0 AndAlso value < Genomes.Count, value, -1)
-        Invalidate()
-      End Set
-    End Property
-    ''' <summary>
-    ''' Setting selects that genome when listed, else none; only a click raises SelectionChanged.
-    ''' </summary>
-    Public Property SelectedGenome As GP_Genome
-      Get
-        Return If(SelectedIndex < 0, Nothing, Genomes(SelectedIndex))
-      End Get
-      Set(value As GP_Genome)
-        SelectedIndex = If(value Is Nothing, -1, Genomes.IndexOf(value))
-      End Set
-    End Property
-
-    Public Sub Clear()
-      Genomes.Clear()
-      m_index = -1
+    Public Overrides Sub Clear()
+      MyBase.Clear()
       Changed()
     End Sub
     Public Sub AddGenome(genome As GP_Genome)
@@ -99,10 +70,7 @@ Namespace Galapagos.GUI
     Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
       MyBase.OnMouseDown(e)
       Dim i As Integer = e.Y \ RowHeight
-      If i < Genomes.Count AndAlso i <> SelectedIndex Then
-        SelectedIndex = i
-        RaiseEvent SelectionChanged(Me, New GP_GenomeEventArgs(SelectedGenome))
-      End If
+      If i < Genomes.Count Then ClickSelect(i)
     End Sub
   End Class
 
