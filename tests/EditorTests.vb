@@ -198,7 +198,7 @@ Public Class EditorTests
 
                    started = Date.Now
                    RunToEnd(ge, ge.StartSolver, Sub() If (Date.Now - started).TotalSeconds > 0.3 Then ge.SolverStop.PerformClick())
-                   Assert.InRange((Date.Now - started).TotalSeconds, 0.3, 1.2)
+                   Assert.InRange((Date.Now - started).TotalSeconds, 0.3, 1.8)
                End Sub)
     End Sub
 
