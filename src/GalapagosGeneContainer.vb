@@ -646,6 +646,7 @@ Public Class GalapagosGeneListObject
 
     Dim rs As DialogResult = edForm.ShowDialog(Instances.DocumentEditor)
     If rs <> Windows.Forms.DialogResult.OK Then
+      edForm.Dispose()
       Exit Sub
     End If
 
@@ -663,6 +664,7 @@ Public Class GalapagosGeneListObject
       Me.RemapToNewLimits(edForm.MinimumScroller.Value, edForm.MaximumScroller.Value)
       Me.ExpireSolution(True)
     End If
+    edForm.Dispose()
   End Sub
 
   Protected Overrides Sub CollectVolatileData_Custom()

@@ -407,8 +407,10 @@ Public Class GalapagosObjectAttributes : Inherits Kernel.GH_Attributes(Of Galapa
     Private Sub Menu_GeneMenuClosing(sender As Object, e As EventArgs)
 
         m_highlight = Guid.Empty
-        ' The handler unhooks itself, so each menu gets exactly one Closing callback.
+        ' The handler unhooks itself and the canvas highlight hook, so each menu gets exactly one
+        ' Closing callback and no paint handler outlives its menu.
         RemoveHandler DirectCast(sender, ToolStripDropDownMenu).Closing, AddressOf Menu_GeneMenuClosing
+        RemoveHandler Instances.ActiveCanvas.CanvasPostPaintObjects, AddressOf Menu_CanvasPaintSliderHighlight
         Instances.InvalidateCanvas()
 
     End Sub
@@ -514,7 +516,7 @@ Public Class GalapagosObjectAttributes : Inherits Kernel.GH_Attributes(Of Galapa
     End Sub
     Private Sub RenderRemoteBox(G As Graphics, doc As GH_Document, id As Guid, fill As Brush, edge As Pen)
 
-        Dim obj As IGH_DocumentObject = doc.FindObject(id, True)
+        Dim obj As IGH_DocumentObject = doc.FindObject(id, False)
         If (obj Is Nothing) Then Return
 
         Dim bnds As Rectangle = GH_Convert.ToRectangle(obj.Attributes.Bounds)

@@ -235,7 +235,7 @@ Public Class EditorTests
                End Sub)
     End Sub
 
-    ''' <summary>Job 17: a genome clicked in the list, selected in the graph, reinstated.</summary>
+    ''' <summary>Job 17: a genome clicked in the list, selected in the graph, reinstated; not once the fitness is gone.</summary>
     <Fact>
     Public Sub ReinstatePutsTheModelAtTheSelectedGenome()
         Ui.Run(Sub()
@@ -250,6 +250,9 @@ Public Class EditorTests
                    ge.ReinstateButton.PerformClick()
                    Assert.Equal(genome.Fitness, Fitness(editor), 9)
                    Assert.Equal(-10 + 20 * genome(0).NormalisedValue, CDbl(Ui.Find(Of GH_NumberSlider)(editor).Value), 2)
+                   Ui.Find(Of GalapagosObject)(editor).Output = Guid.NewGuid()
+                   ge.ReinstateButton.PerformClick()
+                   Assert.False(ge.ReinstateButton.Enabled)
                End Sub)
     End Sub
 

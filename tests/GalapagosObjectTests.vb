@@ -94,7 +94,7 @@ Public Class GalapagosObjectTests
                End Sub)
     End Sub
 
-    ''' <summary>Job 10: right-click opens the Genome menu; its items change the genes, undoably.</summary>
+    ''' <summary>Job 10: right-click opens the Genome menu; its items change the genes, undoably; closing unhooks its highlight.</summary>
     <Fact>
     Public Sub GenomeMenuReplacesRemovesAndClearsWithUndo()
         Ui.Run(Sub()
@@ -120,6 +120,12 @@ Public Class GalapagosObjectTests
                    check("Menu_SelectedSliders", Nothing, {y.InstanceGuid})
                    check("Menu_RemoveSlider", New ToolStripMenuItem With {.Tag = y.InstanceGuid}, {all(0), all(2)})
                    check("Menu_RemoveAll", Nothing, {})
+                   Dim hooks = Function() CType(GetType(GH_Canvas).GetField("CanvasPostPaintObjectsEvent", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(editor.Canvas), [Delegate])?.GetInvocationList().Length
+                   handler("Menu_GeneMenuClosing", New ToolStripDropDownMenu)
+                   Ui.Mouse(editor.Canvas, "OnMouseDown", MouseButtons.Right, New PointF(400, 250))
+                   Assert.Equal(1, hooks())
+                   handler("Menu_GeneMenuClosing", New ToolStripDropDownMenu)
+                   Assert.Null(hooks())
                End Sub)
     End Sub
 
