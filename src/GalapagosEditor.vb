@@ -165,7 +165,7 @@ Public Class GalapagosEditor
             Try
                 Process.Start(New ProcessStartInfo(e.Url.OriginalString) With {.UseShellExecute = True})
                 e.Cancel = True
-            Catch rhinoException As Exception
+            Catch ex As Exception
                 Return
             End Try
         End If
@@ -218,8 +218,7 @@ Public Class GalapagosEditor
         StartUtil(Nothing, 0.05)
     End Sub
     Private Sub mnuStartFromGenome_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuStartFromGenome.Click
-        Dim adam As GP_Genome = Me.SelectedGenome
-        StartUtil(adam, 0.05)
+        StartUtil(Me.SelectedGenome, 0.05)
     End Sub
 
     Private Sub StartUtil(ByVal adam As GP_Genome, ByVal deviation As Double)
@@ -291,7 +290,7 @@ Public Class GalapagosEditor
     Private Sub MutateButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MutateButton.Click
         ' Each click adds 0.1, capped at 0.8. Nine clicks before the next generation give 0.8, not
         ' 0.9.
-        m_mutate += (0.1)
+        m_mutate += 0.1
         m_mutate = Math.Min(m_mutate, 0.8)
     End Sub
     Private Sub NextTrackButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles NextTrackButton.Click
@@ -798,8 +797,8 @@ Public Class GalapagosEditor
         Dim time As System.DateTime = System.DateTime.Now
         ' Feedback refreshes at most every half second. In Improvement mode, a better fitness
         ' arriving inside that window is neither drawn nor stored in m_fitness.
-        If ((Not [next].HasValue) OrElse (Date.Compare(time, [next].Value) >= 0)) Then
-            [next] = New Nullable(Of Date)(time.AddSeconds(0.5))
+        If ((Not m_nextRefresh.HasValue) OrElse (Date.Compare(time, m_nextRefresh.Value) >= 0)) Then
+            m_nextRefresh = time.AddSeconds(0.5)
 
             If ((e.Solver IsNot Nothing) AndAlso (m_SA_TrackDisplay IsNot Nothing)) Then
                 m_SA_TrackDisplay.Invalidate()
@@ -829,7 +828,7 @@ Public Class GalapagosEditor
     ''' This is the earliest time for the next feedback refresh; Nothing means refresh at once. It
     ''' carries over between runs.
     ''' </summary>
-    Private [next] As Nullable(Of Date)
+    Private m_nextRefresh As Nullable(Of Date)
 
     ''' <summary>
     ''' This is an Async Sub, so StartUtil gets control back at the first Await while the run
@@ -894,8 +893,8 @@ Public Class GalapagosEditor
             solver.AbortDelegate = AddressOf AbortDelegate
 
             Dim population As GP_Population = species.Populations.MostRecent
-            Dim stuf As New List(Of IGP_FitnessStatistics)
-            Me.m_GA_Species.SetStatistics(stuf)
+            Dim statistics As New List(Of IGP_FitnessStatistics)
+            Me.m_GA_Species.SetStatistics(statistics)
             Me.m_GA_Species.SetSelection(0)
             Dim sel As GP_SolverInstruction
             Do While True
@@ -910,13 +909,13 @@ Public Class GalapagosEditor
                 Else
 
                     population = species.Populations.MostRecent
-                    stuf.Add(population.FitnessStatistics)
+                    statistics.Add(population.FitnessStatistics)
 
                     ' If the SpeciesStatistics Control is currently showing the latest generation
                     ' we will continue to show the latest generation.....
                     If ((Me.m_GA_Species.SelectedIndex0 = Me.m_GA_Species.SelectedIndex1) AndAlso _
-                        (Me.m_GA_Species.SelectedIndex0 = stuf.Count - 2)) Then
-                        Me.m_GA_Species.SetSelection(stuf.Count - 1)
+                        (Me.m_GA_Species.SelectedIndex0 = statistics.Count - 2)) Then
+                        Me.m_GA_Species.SetSelection(statistics.Count - 1)
                         Me.m_GA_Species.PanOffset = Integer.MinValue
                     End If
                     Me.m_GA_Species.Invalidate()
@@ -932,25 +931,25 @@ Public Class GalapagosEditor
                         ' The population produced by the final Evolve call is recorded too, so the
                         ' last generation appears in the statistics before the loop exits.
                         population = species.Populations.MostRecent
-                        stuf.Add(population.FitnessStatistics)
+                        statistics.Add(population.FitnessStatistics)
                         Exit Do
                     End If
                 End If
             Loop
 
             ' Set up the fittest Genome
-            Dim adam_ As GP_Genome = solver.Species.FittestGenome
+            Dim fittest As GP_Genome = solver.Species.FittestGenome
             ' The fittest genome is evaluated last, through the same call Reinstate uses, so the
             ' model is left at that genome.
-            If (adam_ IsNot Nothing) Then
-                Me.m_delegate.ComputeFitness(adam_)
+            If (fittest IsNot Nothing) Then
+                Me.m_delegate.ComputeFitness(fittest)
             End If
 
             RemoveHandler solver.GenomeSolved, AddressOf Me.GenomeSolved
             Me.txtRecord.Text = solver.Species.CreateDescription
 
-        Catch rhinoException As Exception
-            Grasshopper.Tracing.Assert(New Guid("{0D406C2A-DE2E-4a93-B943-AD91EB24C73E}"), rhinoException.Message)
+        Catch ex As Exception
+            Grasshopper.Tracing.Assert(New Guid("{0D406C2A-DE2E-4a93-B943-AD91EB24C73E}"), ex.Message)
             Return
         Finally
             ' This runs on every exit, including the early Exit Sub when no delegate could be
@@ -1045,14 +1044,14 @@ Public Class GalapagosEditor
             Loop
 
             ' Set up the fittest Genome
-            Dim adam_ As GP_Genome = solver.History.FittestGenome
-            If (adam_ IsNot Nothing) Then
-                Me.m_delegate.ComputeFitness(adam_)
+            Dim fittest As GP_Genome = solver.History.FittestGenome
+            If (fittest IsNot Nothing) Then
+                Me.m_delegate.ComputeFitness(fittest)
             End If
             RemoveHandler solver.GenomeSolved, AddressOf Me.GenomeSolved
 
-        Catch rhinoException As Exception
-            Grasshopper.Tracing.Assert(New Guid("{5F86FB94-A603-4011-AF75-F312A9CC02CC}"), rhinoException.Message)
+        Catch ex As Exception
+            Grasshopper.Tracing.Assert(New Guid("{5F86FB94-A603-4011-AF75-F312A9CC02CC}"), ex.Message)
             Return
         Finally
             Me.EnableEditorMode()
