@@ -141,11 +141,10 @@ Public Class GalapagosObjectAttributes : Inherits Kernel.GH_Attributes(Of Galapa
     End Property
     Public ReadOnly Property FitnessBox As RectangleF
         Get
-            Dim ratio As RectangleF = Me.GeneBox
-            Dim bnds As RectangleF = ratio
+            Dim bnds As RectangleF = Me.GeneBox
             ' The Fitness box is a copy of the Genome box moved down one cell, spanning (5,20)
             ' to (55,40) for a pivot at (0,0).
-            bnds.Y = ratio.Bottom
+            bnds.Y = bnds.Bottom
             Return bnds
         End Get
     End Property
@@ -162,18 +161,18 @@ Public Class GalapagosObjectAttributes : Inherits Kernel.GH_Attributes(Of Galapa
 
     Public ReadOnly Property GeneGrip As PointF
         Get
-            Dim ratio As RectangleF = Me.GeneBox
+            Dim box As RectangleF = Me.GeneBox
             ' The gene grip sits on the left edge of the body, level with the middle of the
             ' Genome box: (0,10) for a pivot at (0,0).
-            Return New PointF(Me.m_objectBounds.X, CSng(ratio.Y + 0.5F * ratio.Height))
+            Return New PointF(Me.m_objectBounds.X, box.Y + 0.5F * box.Height)
         End Get
     End Property
     Public ReadOnly Property FitnessGrip As PointF
         Get
-            Dim ratio As RectangleF = Me.FitnessBox
+            Dim box As RectangleF = Me.FitnessBox
             ' The fitness grip sits on the bottom edge of the body, under the middle of the
             ' Fitness box: (30,40) for a pivot at (0,0).
-            Return New PointF(CSng(ratio.X + 0.5F * ratio.Width), Me.m_objectBounds.Bottom)
+            Return New PointF(box.X + 0.5F * box.Width, Me.m_objectBounds.Bottom)
         End Get
     End Property
 
@@ -186,8 +185,8 @@ Public Class GalapagosObjectAttributes : Inherits Kernel.GH_Attributes(Of Galapa
         If (GH_GraphicsUtil.Distance(e.CanvasLocation, Me.GeneGrip) <= 10) Then
 
             'start dragging a wire from here.
-            Dim mic As New GalapagosGenomeLinker(sender, e, Me.Owner)
-            sender.ActiveInteraction = mic
+            Dim linker As New GalapagosGenomeLinker(sender, e, Me.Owner)
+            sender.ActiveInteraction = linker
             Return GH_ObjectResponse.Handled
 
         End If
@@ -195,8 +194,8 @@ Public Class GalapagosObjectAttributes : Inherits Kernel.GH_Attributes(Of Galapa
         If (GH_GraphicsUtil.Distance(e.CanvasLocation, Me.FitnessGrip) <= 10) Then
 
             'start dragging a wire from here
-            Dim mic As New GalapagosFitnessLinker(sender, e, Me.Owner)
-            sender.ActiveInteraction = mic
+            Dim linker As New GalapagosFitnessLinker(sender, e, Me.Owner)
+            sender.ActiveInteraction = linker
             Return GH_ObjectResponse.Handled
 
         End If
@@ -455,9 +454,6 @@ Public Class GalapagosObjectAttributes : Inherits Kernel.GH_Attributes(Of Galapa
         m_capsule.Font = Kernel.GH_FontServer.LargeAdjusted
         m_capsule.TextOrientation = GH_Orientation.lt_rb
 
-        Dim gene_b As RectangleF = Me.GeneBox
-        Dim fitness_b As RectangleF = Me.FitnessBox
-
         m_capsule.AddInputGrip(Me.GeneGrip.Y)
         m_capsule.AddInputGrip(Me.FitnessGrip.X, Me.FitnessGrip.Y)
 
@@ -589,15 +585,15 @@ Public Class GalapagosObjectAttributes : Inherits Kernel.GH_Attributes(Of Galapa
         Dim dX As Single = GH_GraphicsUtil.Distance(anchor, pS)
 
         Dim pth As New GraphicsPath
-        pth.AddBezier(anchor, New PointF(CSng(anchor.X - 0.5F * dX), CSng(anchor.Y)), _
+        pth.AddBezier(anchor, New PointF(anchor.X - 0.5F * dX, anchor.Y), _
                               pS, pS)
         Return pth
 
     End Function
     Public Shared Function FloatingTargetWirePath(anchor As PointF, target As RectangleF) As GraphicsPath
 
-        Dim pE As PointF = New PointF(CSng(target.X + 0.5F * target.Width), CSng(target.Top))
-        Dim dY As Single = Math.Abs(CSng(anchor.Y - pE.Y))
+        Dim pE As PointF = New PointF(target.X + 0.5F * target.Width, target.Top)
+        Dim dY As Single = Math.Abs(anchor.Y - pE.Y)
         ' A minimum spread of 5 keeps the curve from collapsing to a flat line when the grip
         ' and the target are at the same height.
         If (dY < 5.0) Then
@@ -605,22 +601,22 @@ Public Class GalapagosObjectAttributes : Inherits Kernel.GH_Attributes(Of Galapa
         End If
 
         Dim pth As New GraphicsPath
-        pth.AddBezier(anchor, New PointF(CSng(anchor.X), CSng(anchor.Y + 0.5 * dY)), _
-                              New PointF(CSng(pE.X), CSng(pE.Y - 0.5 * dY)), pE)
+        pth.AddBezier(anchor, New PointF(anchor.X, CSng(anchor.Y + 0.5 * dY)), _
+                              New PointF(pE.X, CSng(pE.Y - 0.5 * dY)), pE)
         Return pth
 
     End Function
     Public Shared Function LinkedTargetWirePath(anchor As PointF, target As RectangleF) As GraphicsPath
 
-        Dim pE As PointF = New PointF(target.Right, CSng(target.Top + 0.5F * target.Height))
-        Dim dY As Single = Math.Abs(CSng(anchor.Y - pE.Y))
+        Dim pE As PointF = New PointF(target.Right, target.Top + 0.5F * target.Height)
+        Dim dY As Single = Math.Abs(anchor.Y - pE.Y)
         If (dY < 5.0) Then
             dY = 5.0F
         End If
 
         Dim pth As New GraphicsPath
-        pth.AddBezier(anchor, New PointF(CSng(anchor.X), CSng(anchor.Y + 0.5 * dY)), _
-                              New PointF(CSng(pE.X + 0.5 * dY), CSng(pE.Y)), pE)
+        pth.AddBezier(anchor, New PointF(anchor.X, CSng(anchor.Y + 0.5 * dY)), _
+                              New PointF(CSng(pE.X + 0.5 * dY), pE.Y), pE)
         Return pth
 
     End Function
