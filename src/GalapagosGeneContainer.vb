@@ -162,12 +162,12 @@ Public Class GalapagosGeneListObjectAttributes
       m_mode = MouseMode.None
 
       'Need to scroll?
-      Dim rgx As RectangleF = ScrollRegion
-      If rgx.Contains(e.CanvasLocation) Then
-        Dim rSlider As RectangleF = m_scroll.ScrollBar(rgx)
+      Dim scrollRgn As RectangleF = ScrollRegion
+      If scrollRgn.Contains(e.CanvasLocation) Then
+        Dim rSlider As RectangleF = m_scroll.ScrollBar(scrollRgn)
         If rSlider.Contains(e.CanvasLocation) Then
           m_mode = MouseMode.Scrolling
-          m_scroll.BeginDrag(rgx, e.CanvasY)
+          m_scroll.BeginDrag(scrollRgn, e.CanvasY)
           Return GH_ObjectResponse.Capture
         Else
           Return GH_ObjectResponse.Handled
@@ -175,15 +175,15 @@ Public Class GalapagosGeneListObjectAttributes
       End If
 
       'Need to slide?
-      Dim rgt As RectangleF = ContentRegion
-      If rgt.Contains(e.CanvasLocation) Then
+      Dim contentRgn As RectangleF = ContentRegion
+      If contentRgn.Contains(e.CanvasLocation) Then
         Dim ix As List(Of Rectangle) = Nothing
         Dim rs As List(Of Rectangle) = Nothing
         ItemBounds(ix, rs)
 
         For i As Integer = 0 To rs.Count - 1
-          Dim rsrg As RectangleF = rs(i)
-          If Not rsrg.Contains(e.CanvasLocation) Then Continue For
+          Dim sliderRgn As RectangleF = rs(i)
+          If Not sliderRgn.Contains(e.CanvasLocation) Then Continue For
 
           m_slider = New GH_SliderBase
           m_slider.Font = GH_FontServer.ConsoleSmallAdjusted
@@ -192,7 +192,7 @@ Public Class GalapagosGeneListObjectAttributes
           m_slider.Maximum = Owner.Maximum
           m_slider.Value = Owner.Value(i)
           m_slider.GripDisplay = GH_SliderGripDisplay.Caged
-          m_slider.Bounds = GH_Convert.ToRectangle(rsrg)
+          m_slider.Bounds = GH_Convert.ToRectangle(sliderRgn)
           ' The gene index is parked in TickCount so RespondToMouseMove knows which gene to
           ' write; this slider never draws ticks, so the field is otherwise unused here.
           m_slider.TickCount = i
@@ -282,9 +282,9 @@ Public Class GalapagosGeneListObjectAttributes
 
         graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
         Dim scroll As System.Drawing.Drawing2D.GraphicsPath = GH_CapsuleRenderEngine.CreateRoundedRectangle(m_scroll.ScrollBar(ScrollRegion), 8)
-        Dim scrolb As New System.Drawing.SolidBrush(Color.FromArgb(100, 0, 0, 0))
-        graphics.FillPath(scrolb, scroll)
-        scrolb.Dispose()
+        Dim scrollBrush As New System.Drawing.SolidBrush(Color.FromArgb(100, 0, 0, 0))
+        graphics.FillPath(scrollBrush, scroll)
+        scrollBrush.Dispose()
         scroll.Dispose()
     End Select
   End Sub
@@ -549,7 +549,7 @@ Public Class GalapagosGeneListObject
         ' At most five decimals count; range 100 with 2 decimals gives 10000 ticks.
         nEstReal = CDec(CDbl(nCodomain) * (10.0 ^ System.Math.Min(Me.Decimals, 5)))
       Else
-        nEstReal = CDec(nCodomain)
+        nEstReal = nCodomain
       End If
 
       If nEstReal >= nEstimate Then
@@ -574,7 +574,7 @@ Public Class GalapagosGeneListObject
       If index >= Me.Count Then Throw New ArgumentOutOfRangeException("index must be smaller than the size of the collection")
 
       Dim nCount As Integer = Me.TickCount
-      Dim nNorm As Decimal = CDec(CDbl(value) / CDbl(nCount))
+      Dim nNorm As Decimal = CDec(value / nCount)
 
       Me(index) = nNorm
     End Set
@@ -585,8 +585,8 @@ Public Class GalapagosGeneListObject
     MyBase.Menu_AppendGraftParameter(menu)
     GH_DocumentObject.Menu_AppendSeparator(menu)
 
-    Dim ilItems As ToolStripMenuItem = GH_DocumentObject.Menu_AppendItem(menu, "Edit...", AddressOf Menu_ShowEditorClicked)
-    ilItems.Font = GH_FontServer.NewFont(ilItems.Font, FontStyle.Bold)
+    Dim editItem As ToolStripMenuItem = GH_DocumentObject.Menu_AppendItem(menu, "Edit...", AddressOf Menu_ShowEditorClicked)
+    editItem.Font = GH_FontServer.NewFont(editItem.Font, FontStyle.Bold)
 
     GH_DocumentObject.Menu_AppendItem(menu, "Randomize 1%", AddressOf Menu_RandomizeOnePercent)
     GH_DocumentObject.Menu_AppendItem(menu, "Randomize 10%", AddressOf Menu_RandomizeTenPercent)
