@@ -12,7 +12,7 @@ Public Class Galapagos_NumericSettingsUI
 #Region "Form Load, Destruction, Pruderation"
 
     ' On Load
-    Private Sub Galapagos_AbortSettingsUI_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub Galapagos_NumericSettingsUI_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
 
         ' The label is set once before subscribing, so it is correct even if the level never
         ' changes.
