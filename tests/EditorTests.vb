@@ -62,7 +62,7 @@ Public Class EditorTests
         Return genome.Select(Function(g) g.NormalisedValue).ToArray()
     End Function
 
-    ''' <summary>Issues 3/6: ComputeFitness sets the genes, solves and reads the fitness; no number gives NaN.</summary>
+    ''' <summary>ComputeFitness sets the genes, solves and reads the fitness; no number gives NaN.</summary>
     <Fact>
     Public Sub FitnessDelegateSetsGenesAndReadsTheFitness()
         Ui.Run(Sub()
@@ -90,7 +90,7 @@ Public Class EditorTests
                End Sub)
     End Sub
 
-    ''' <summary>Job 12: edits a copy of the settings; Cancel drops, OK stores; host disabled meanwhile.</summary>
+    ''' <summary>Edits a copy of the settings; Cancel drops, OK stores; host disabled meanwhile.</summary>
     <Fact>
     Public Sub EditorEditsACopyOfTheSettings()
         Ui.Run(Sub()
@@ -113,7 +113,7 @@ Public Class EditorTests
                End Sub)
     End Sub
 
-    ''' <summary>Job 14: generations, views of one, display factor, Mutate cap, model at the fittest, record.</summary>
+    ''' <summary>Generations, views of one, display factor, Mutate cap, model at the fittest, record.</summary>
     <Fact>
     Public Sub EvolutionaryRunEndsAtTheFittestGenome()
         Ui.Run(Sub()
@@ -143,7 +143,7 @@ Public Class EditorTests
                End Sub)
     End Sub
 
-    ''' <summary>Job 14 rules: from sliders spreads by 0.05; from genome needs a selection, seeds if counts match.</summary>
+    ''' <summary>Start rules: from sliders spreads by 0.05; from genome needs a selection, seeds if counts match.</summary>
     <Fact>
     Public Sub SeedGenomeIsUsedOnlyWhenTheCountsMatch()
         Ui.Run(Sub()
@@ -176,7 +176,7 @@ Public Class EditorTests
                End Sub)
     End Sub
 
-    ''' <summary>Jobs 14/16: runtime limit and Stop end a run; preview None stops drawing while running.</summary>
+    ''' <summary>Runtime limit and Stop end a run; preview None stops drawing while running.</summary>
     <Fact>
     Public Sub RuntimeLimitAndStopEndARun()
         Ui.Run(Sub()
@@ -202,7 +202,7 @@ Public Class EditorTests
                End Sub)
     End Sub
 
-    ''' <summary>Job 15: temperature, list of at most 25, Next track, Stop; model at the fittest.</summary>
+    ''' <summary>Temperature, list of at most 25, Next track, Stop; model at the fittest.</summary>
     <Fact>
     Public Sub AnnealingRunTracksUntilStopped()
         Ui.Run(Sub()
@@ -235,7 +235,7 @@ Public Class EditorTests
                End Sub)
     End Sub
 
-    ''' <summary>Job 17: a genome clicked in the list, selected in the graph, reinstated; not once the fitness is gone.</summary>
+    ''' <summary>A genome clicked in the list, selected in the graph, reinstated; not once the fitness is gone.</summary>
     <Fact>
     Public Sub ReinstatePutsTheModelAtTheSelectedGenome()
         Ui.Run(Sub()
@@ -256,7 +256,7 @@ Public Class EditorTests
                End Sub)
     End Sub
 
-    ''' <summary>Job 18: About shows the modal banner over the editor.</summary>
+    ''' <summary>About shows the modal banner over the editor.</summary>
     <Fact>
     Public Sub AboutShowsTheBanner()
         Ui.Run(Sub()
@@ -272,7 +272,7 @@ Public Class EditorTests
                End Sub)
     End Sub
 
-    ''' <summary>Job 19: a link the system takes is cancelled (Mono 6.8 takes none); about:blank passes.</summary>
+    ''' <summary>A link the system takes is cancelled (Mono 6.8 takes none); about:blank passes.</summary>
     <Fact>
     Public Sub BlogLinksOpenInTheSystemBrowser()
         Dim dir = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())

@@ -36,7 +36,7 @@ Public Class GalapagosObjectTests
         Return DirectCast(Ui.Find(Of GalapagosObject)(editor).Attributes, GalapagosObjectAttributes)
     End Function
 
-    ''' <summary>Job 7: capsule and labels; wires and highlight boxes once linked and selected.</summary>
+    ''' <summary>Capsule and labels; wires and highlight boxes once linked and selected.</summary>
     <Fact>
     Public Sub CanvasDrawsCapsuleLabelsWiresAndHighlights()
         Ui.Run(Sub()
@@ -54,7 +54,7 @@ Public Class GalapagosObjectTests
                End Sub)
     End Sub
 
-    ''' <summary>Job 7, attribute rules: boxes, grips, bounds from the pivot; tooltip per box.</summary>
+    ''' <summary>Attribute rules: boxes, grips, bounds from the pivot; tooltip per box.</summary>
     <Fact>
     Public Sub BoxesGripsAndTooltipsFollowThePivot()
         Ui.Run(Sub()
@@ -76,7 +76,7 @@ Public Class GalapagosObjectTests
                End Sub)
     End Sub
 
-    ''' <summary>Jobs 8/9: Genome wire on empty canvas or a non-slider: no change; Fitness link undoes.</summary>
+    ''' <summary>Genome wire on empty canvas or a non-slider: no change; Fitness link undoes.</summary>
     <Fact>
     Public Sub WiresReleasedElsewhereChangeNothingAndFitnessLinkUndoes()
         Ui.Run(Sub()
@@ -94,7 +94,7 @@ Public Class GalapagosObjectTests
                End Sub)
     End Sub
 
-    ''' <summary>Job 10: right-click opens the Genome menu; its items change the genes, undoably; closing unhooks its highlight.</summary>
+    ''' <summary>Right-click opens the Genome menu; its items change the genes, undoably; closing unhooks its highlight.</summary>
     <Fact>
     Public Sub GenomeMenuReplacesRemovesAndClearsWithUndo()
         Ui.Run(Sub()
@@ -129,7 +129,7 @@ Public Class GalapagosObjectTests
                End Sub)
     End Sub
 
-    ''' <summary>Job 11: links and edited settings survive Write, XML and Read.</summary>
+    ''' <summary>Links and edited settings survive Write, XML and Read.</summary>
     <Fact>
     Public Sub SaveAndOpenKeepLinksAndSettings()
         Ui.Run(Sub()

@@ -23,7 +23,7 @@ Public Class SettingsPanelTests
         Return DirectCast(items, IEnumerable(Of Tuple(Of String, Decimal, String))).Select(Function(p) p.Item1).ToArray()
     End Function
 
-    ''' <summary>Job 13: clicked and typed values go into the settings.</summary>
+    ''' <summary>Clicked and typed values go into the settings.</summary>
     <Fact>
     Public Sub EditsGoIntoTheSettings()
         Ui.Run(Sub()
@@ -55,7 +55,7 @@ Public Class SettingsPanelTests
                End Sub)
     End Sub
 
-    ''' <summary>Job 13: presets, gradient tints, wording following the prudery level.</summary>
+    ''' <summary>Presets, gradient tints, wording following the prudery level.</summary>
     <Fact>
     Public Sub PresetsGradientsAndPruderyWording()
         Dim level = CentralSettings.PruderyLevel
